@@ -44,13 +44,13 @@ Module Module1
             Try
                 ' If the plugin fails to load, _SpiEnb stays False and plugin formats are not
                 ' decoded.
-                _SPI = New OzSPI.OzSpi("\spi")
+                _SPI = New OzSPI.OzSpi(Path.DirectorySeparatorChar & "spi")
                 _SPIExtList = _SPI.CorrespondingType
                 _SpiEnb = True
             Catch ex As Exception
                 _SpiEnb = False
             End Try
-            If Directory.Exists(_StrUp & "\Temp") = False Then Directory.CreateDirectory(_StrUp & "\Temp")
+            If Directory.Exists(Path.Combine(_StrUp, "Temp")) = False Then Directory.CreateDirectory(Path.Combine(_StrUp, "Temp"))
             Application.Run(_Form1)
         Catch ex As Exception
             _LogOut(ex)
@@ -68,8 +68,8 @@ Module Module1
             Next
 
             If _Form1._CB_Del.Checked = True Then
-                If Directory.Exists(_CurFold & "\thumbs") = True Then
-                    For Each foundFile As String In My.Computer.FileSystem.GetFiles(_CurFold & "\thumbs")
+                If Directory.Exists(Path.Combine(_CurFold, "thumbs")) = True Then
+                    For Each foundFile As String In My.Computer.FileSystem.GetFiles(Path.Combine(_CurFold, "thumbs"))
                         ' A thumbnail survives if any top-level file in the source folder has the
                         ' same base name with any extension. For example, thumbs\a.jpg is kept
                         ' while a.png, or even a.txt, exists.
@@ -99,15 +99,15 @@ Module Module1
         Try
             ' Thumbs folders are never scanned as sources and never recursed into, matched without
             ' regard to case.
-            If _SrcFolder.ToLower.EndsWith("\thumbs") Then Exit Sub
+            If _SrcFolder.ToLower.EndsWith(Path.DirectorySeparatorChar & "thumbs") Then Exit Sub
             For Each foundFolder As String In My.Computer.FileSystem.GetDirectories(_SrcFolder)
-                If foundFolder.ToLower.EndsWith("\thumbs") = False Then
+                If foundFolder.ToLower.EndsWith(Path.DirectorySeparatorChar & "thumbs") = False Then
                     For Each foundFile As String In My.Computer.FileSystem.GetFiles(foundFolder)
                         _MkTN(foundFile)
                     Next
                     If _Form1._CB_Del.Checked = True Then
-                        If Directory.Exists(foundFolder & "\thumbs") = True Then
-                            For Each foundFile As String In My.Computer.FileSystem.GetFiles(foundFolder & "\thumbs")
+                        If Directory.Exists(Path.Combine(foundFolder, "thumbs")) = True Then
+                            For Each foundFile As String In My.Computer.FileSystem.GetFiles(Path.Combine(foundFolder, "thumbs"))
                                 Dim FList As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(foundFolder, FileIO.SearchOption.SearchTopLevelOnly, System.IO.Path.GetFileNameWithoutExtension(foundFile) & ".*")
                                 If FList.Count = 0 Then
                                     _DelCnt = _DelCnt + 1
@@ -136,7 +136,7 @@ Module Module1
             Dim _OutFmt As String, _pItem As PropertyItem, _PLeft As Integer, _PTop As Integer, _ImageW As Integer, _ImageH As Integer
             If _SrcFile = "" Then Exit Sub
             If System.IO.File.Exists(_SrcFile) = False Then Exit Sub
-            If Path.GetDirectoryName(_SrcFile).ToLower.EndsWith("\thumbs") Then Exit Sub
+            If Path.GetDirectoryName(_SrcFile).ToLower.EndsWith(Path.DirectorySeparatorChar & "thumbs") Then Exit Sub
             ' Zero-length files are skipped here, so the file mapping below, which maps the whole
             ' file by passing size 0, never meets an empty file.
             If FileLen(_SrcFile) = 0 Then Exit Sub
@@ -156,9 +156,7 @@ Module Module1
                 Exit Sub
             End If
             If Array.IndexOf(_ExtList, _Ext) > -1 OrElse Array.IndexOf(_SPIExtList, _Ext) > -1 Then
-                ' "Thumbs" and "thumbs" name the same folder because Windows paths are
-                ' case-insensitive.
-                _fn = Path.GetDirectoryName(_SrcFile) & "\Thumbs\" & Path.GetFileNameWithoutExtension(_SrcFile) & _OutFmt
+                _fn = Path.Combine(Path.GetDirectoryName(_SrcFile), "thumbs", Path.GetFileNameWithoutExtension(_SrcFile) & _OutFmt)
                 ' When this box is checked, an existing thumbnail is kept and its source is
                 ' counted as skipped.
                 If _Form1._CB_OvrWrt.Checked = True AndAlso System.IO.File.Exists(_fn) = True Then
@@ -166,7 +164,7 @@ Module Module1
                 Else
                     ' _OpeCnt counts attempts, including ones that fail in the Try below.
                     _Form1._StsMsg.Text = _SrcFile & " -> " & Path.GetFileName(_fn) : _Form1._Sts.Refresh() : _OpeCnt = _OpeCnt + 1
-                    If Directory.Exists(Path.GetDirectoryName(_SrcFile) & "\thumbs") = False Then Directory.CreateDirectory(Path.GetDirectoryName(_SrcFile) & "\thumbs")
+                    If Directory.Exists(Path.Combine(Path.GetDirectoryName(_SrcFile), "thumbs")) = False Then Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(_SrcFile), "thumbs"))
                     Try
                         If Array.IndexOf(_ExtList, _Ext) > -1 Then
                             ' クイックロード(できるかどうか不明)
@@ -191,13 +189,13 @@ Module Module1
                                     UnmapViewOfFile(_hMap)
                                     CloseHandle(_hFileMap)
                                     _Strm = New System.IO.MemoryStream(_Buf)
-                                    _BMP = Bitmap.FromStream(_Strm)
+                                    _BMP = _ToBitmap(Bitmap.FromStream(_Strm))
                                 Else
-                                    _BMP = Bitmap.FromFile(_SrcFile)
+                                    _BMP = _ToBitmap(Bitmap.FromFile(_SrcFile))
                                 End If
                                 CloseHandle(_hFile)
                             Else
-                                _BMP = Bitmap.FromFile(_SrcFile)
+                                _BMP = _ToBitmap(Bitmap.FromFile(_SrcFile))
                             End If
                         ElseIf _SpiEnb = True AndAlso Array.IndexOf(_SPIExtList, _Ext) > -1 Then
                             ' Extensions not built in are decoded by the plugin, which is only
@@ -334,6 +332,14 @@ Module Module1
     End Sub
 
     ''' <summary>
+    ''' A Metafile (.wmf) is drawn into a Bitmap; every other image stays as it was loaded.
+    ''' </summary>
+    Private Function _ToBitmap(ByVal _Img As Image) As Bitmap
+        If TypeOf _Img Is Metafile Then Return New Bitmap(_Img)
+        Return _Img
+    End Function
+
+    ''' <summary>
     ''' Writes the thumbnail as a GIF in the Temp folder so the GIF encoder reduces it to a
     ''' 256-colour palette. The file is then reloaded and saved as PNG or BMP. The Temp folder is
     ''' created in Main.
@@ -344,7 +350,7 @@ Module Module1
             ' The temp name is taken from the destination's base name only. Files with the same
             ' name in different folders reuse this path, which works because files are processed
             ' one at a time.
-            Dim _MkFile As String = _StrUp & "\Temp\" & Path.GetFileNameWithoutExtension(_DstFile) & ".gif"
+            Dim _MkFile As String = Path.Combine(_StrUp, "Temp", Path.GetFileNameWithoutExtension(_DstFile) & ".gif")
             _TN.Save(_MkFile, System.Drawing.Imaging.ImageFormat.Gif)
 
             ' クイックロード(できるかどうか不明)
@@ -381,11 +387,11 @@ Module Module1
 
     Public Sub _ReadIni()
         Try
-            If File.Exists(_StrUp & "\OzMkTn.txt") = True Then
+            If File.Exists(Path.Combine(_StrUp, "OzMkTn.txt")) = True Then
                 Dim _S As String
                 ' Code page 932 must match the one used in _OutIni, so folder names written there
                 ' read back unchanged.
-                Using _Stream As New StreamReader(_StrUp & "\OzMkTn.txt", System.Text.Encoding.GetEncoding(932))
+                Using _Stream As New StreamReader(Path.Combine(_StrUp, "OzMkTn.txt"), System.Text.Encoding.GetEncoding(932))
                     While _Stream.Peek >= 0
                         _S = Trim(_Stream.ReadLine)
                         If _S <> "" Then
@@ -439,7 +445,7 @@ Module Module1
     Public Sub _OutIni()
         Try
             ' Rewrites the whole file. Each key must match a prefix that _ReadIni tests.
-            Using _IniFile As New StreamWriter(_StrUp & "\OzMkTn.txt", False, System.Text.Encoding.GetEncoding(932))
+            Using _IniFile As New StreamWriter(Path.Combine(_StrUp, "OzMkTn.txt"), False, System.Text.Encoding.GetEncoding(932))
                 _IniFile.WriteLine("X=" & _Form1.Location.X.ToString)
                 _IniFile.WriteLine("Y=" & _Form1.Location.Y.ToString)
                 _IniFile.WriteLine("OutH=" & _Form1._T_OutH.Text) : _IniFile.WriteLine("OutW=" & _Form1._T_OutW.Text)
@@ -469,7 +475,7 @@ Module Module1
         Try
             ' Append is False, so only the latest exception is kept. Errors while logging are
             ' swallowed so they never propagate.
-            Dim _LogObj As New StreamWriter(Application.StartupPath & "\Err.log", False, System.Text.Encoding.GetEncoding(932))
+            Dim _LogObj As New StreamWriter(Path.Combine(Application.StartupPath, "Err.log"), False, System.Text.Encoding.GetEncoding(932))
             _LogObj.WriteLine(Now.ToString)
             _LogObj.WriteLine(_OutEx.ToString)
             _LogObj.Close()
