@@ -28,7 +28,7 @@ Public Class ThumbnailTests
     End Sub
 
     <Fact>
-    Public Sub OverwriteOffSkipsAnExistingThumbnail()
+    Public Sub NoOverwriteSkipsAnExistingThumbnail()
         Dim d As String = NewFolder()
         Picture(Path.Combine(d, "a.png"), 200, 100, Color.Red)
         Directory.CreateDirectory(Path.Combine(d, "thumbs"))
