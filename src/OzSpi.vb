@@ -30,7 +30,6 @@ Namespace OzSPI
         ''' missing folder means no plug-ins.
         ''' </summary>
         Public Sub New(ByVal _Dir As String)
-            Dim _Types As New List(Of String)
             Dim _SpiDir As String = Application.StartupPath & _Dir
             If Directory.Exists(_SpiDir) Then
                 For Each _File As String In Directory.GetFiles(_SpiDir, "*.spi")
@@ -51,11 +50,10 @@ Namespace OzSPI
                         Next
                         _No = _No + 2
                     End While
-                    _Types.AddRange(_P._Exts)
                     _Plugins.Add(_P)
                 Next
             End If
-            CorrespondingType = _Types.Distinct.ToArray
+            CorrespondingType = _Plugins.SelectMany(Function(_P As _Plugin) _P._Exts).Distinct.ToArray
         End Sub
 
         Private Function _Proc(ByVal _hLib As IntPtr, ByVal _Name As String, ByVal _Type As Type) As [Delegate]

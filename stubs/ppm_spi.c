@@ -4,7 +4,6 @@
  * 24-bit bottom-up DIB. Memory it hands out is malloc'd, which the kernel32 stand-in's
  * LocalLock and LocalFree take.
  */
-#include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
