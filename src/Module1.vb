@@ -9,7 +9,7 @@ Module Module1
     Dim _Form1 As New Form1
     Private _LocX As Integer, _LocY As Integer
     Dim _SchPath(0) As String
-    Dim _ShareName As String = "CrtImage"
+    Dim _ShareName As String = "CrtImage" & System.Diagnostics.Process.GetCurrentProcess.Id.ToString
     Dim _hFileMap As Integer, _hFile As Integer, _FileSize As Integer, _OpeCnt As Integer, _DelCnt As Integer
     Dim _SPIExtList() As String, _Flt As String, _StrUp As String
     Dim _ExifValid As Boolean, _Strm As System.IO.MemoryStream
@@ -155,7 +155,7 @@ Module Module1
             Else
                 Exit Sub
             End If
-            If Array.IndexOf(_ExtList, _Ext) > -1 OrElse Array.IndexOf(_SPIExtList, _Ext) > -1 Then
+            If Array.IndexOf(_ExtList, _Ext) > -1 OrElse (_SpiEnb = True AndAlso Array.IndexOf(_SPIExtList, _Ext) > -1) Then
                 _fn = Path.Combine(Path.GetDirectoryName(_SrcFile), "thumbs", Path.GetFileNameWithoutExtension(_SrcFile) & _OutFmt)
                 ' When this box is checked, an existing thumbnail is kept and its source is
                 ' counted as skipped.
@@ -188,12 +188,13 @@ Module Module1
                                     Marshal.Copy(_hMap, _Buf, 0, _FileSize)
                                     UnmapViewOfFile(_hMap)
                                     CloseHandle(_hFileMap)
+                                    CloseHandle(_hFile)
                                     _Strm = New System.IO.MemoryStream(_Buf)
                                     _BMP = _ToBitmap(Bitmap.FromStream(_Strm))
                                 Else
+                                    CloseHandle(_hFile)
                                     _BMP = _ToBitmap(Bitmap.FromFile(_SrcFile))
                                 End If
-                                CloseHandle(_hFile)
                             Else
                                 _BMP = _ToBitmap(Bitmap.FromFile(_SrcFile))
                             End If
@@ -225,7 +226,7 @@ Module Module1
                                 _G.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                                 _G.DrawImage(_BMP, 0, 0, New RectangleF(_WndX, _WndY, _WndW, _WndH), GraphicsUnit.Pixel)
                             End Using
-                            _BMP = _tBMP
+                            _BMP.Dispose() : _BMP = _tBMP
                         End If
 
                         _ImageW = _BMP.Width : _ImageH = _BMP.Height : _OutW = _Form1._T_OutW.Text : _OutH = _Form1._T_OutH.Text
@@ -379,6 +380,7 @@ Module Module1
             Else
                 _pBMP.Save(_DstFile, System.Drawing.Imaging.ImageFormat.Bmp)
             End If
+            _pBMP.Dispose()
             File.Delete(_MkFile)
         Catch ex As Exception
             _LogOut(ex)

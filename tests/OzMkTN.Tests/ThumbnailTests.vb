@@ -14,6 +14,22 @@ Public Class ThumbnailTests
         Next
     End Sub
 
+    Private Declare Function readlink Lib "libc" (ByVal _Link As String, ByVal _Buf As Byte(), ByVal _Size As Integer) As Integer
+
+    <Fact>
+    Public Sub AFileThatCannotBeDecodedIsLeftClosedAndTheRunGoesOn()
+        Dim d As String = NewFolder()
+        File.WriteAllText(Path.Combine(d, "bad.jpg"), "not a picture")
+        Picture(Path.Combine(d, "a.png"), 200, 100, Color.Red)
+        Assert.Equal("2ﾌｧｲﾙ処理しました", Go(d))
+        Assert.True(File.Exists(Path.Combine(d, "thumbs", "a.jpg")))
+        Dim _Buf(4095) As Byte
+        For Each _Fd As String In Directory.GetFiles("/proc/self/fd")
+            Dim _Len As Integer = readlink(_Fd, _Buf, _Buf.Length)
+            Assert.NotEqual(Path.Combine(d, "bad.jpg"), Text.Encoding.UTF8.GetString(_Buf, 0, Math.Max(_Len, 0)))
+        Next
+    End Sub
+
     <Fact>
     Public Sub EachFolderGetsItsOwnThumbsAndASecondRunDoesNotNest()
         Dim d As String = NewFolder()
