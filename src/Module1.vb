@@ -177,6 +177,7 @@ Module Module1
                             ' FromFile fallback.
                             If _hFile > 0 Then
                                 _hFileMap = CreateFileMapping(_hFile, 0, PAGE_READONLY, 0, 0, _ShareName)
+                                CloseHandle(_hFile)
                                 If _hFileMap > 0 Then
                                     _hMap = MapViewOfFile(_hFileMap, FILE_MAP_READ, 0, 0, _FileSize)
                                     ' The whole file is copied into a managed buffer so the view
@@ -188,11 +189,9 @@ Module Module1
                                     Marshal.Copy(_hMap, _Buf, 0, _FileSize)
                                     UnmapViewOfFile(_hMap)
                                     CloseHandle(_hFileMap)
-                                    CloseHandle(_hFile)
                                     _Strm = New System.IO.MemoryStream(_Buf)
                                     _BMP = _ToBitmap(Bitmap.FromStream(_Strm))
                                 Else
-                                    CloseHandle(_hFile)
                                     _BMP = _ToBitmap(Bitmap.FromFile(_SrcFile))
                                 End If
                             Else
