@@ -295,11 +295,9 @@ Module Module1
                                     _TN.Save(_fn, System.Drawing.Imaging.ImageFormat.Jpeg)
                                     Dim _Params As New EncoderParameters(1)
                                     _Params.Param(0) = New EncoderParameter(Encoder.Quality, CInt(_Form1._T_WrtQty.Text))
-                                    Dim _EncId As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders()
-                                    For Each _CodecInfo As ImageCodecInfo In _EncId
+                                    For Each _CodecInfo As ImageCodecInfo In ImageCodecInfo.GetImageEncoders()
                                         If _CodecInfo.MimeType = "image/jpeg" Then
-                                            Dim _encinfo As ImageCodecInfo = _CodecInfo
-                                            _TN.Save(_fn, _encinfo, _Params)
+                                            _TN.Save(_fn, _CodecInfo, _Params)
                                         End If
                                     Next
                                 Case ".bmp"
