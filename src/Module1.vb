@@ -356,6 +356,7 @@ Module Module1
             _hFile = CreateFile(_MkFile, GENERIC_READ, 0, 0, OPEN_EXISTING, 0, 0)
             If _hFile > 0 Then
                 _hFileMap = CreateFileMapping(_hFile, 0, PAGE_READONLY, 0, 0, _ShareName)
+                CloseHandle(_hFile)
                 If _hFileMap > 0 Then
                     _hMap = MapViewOfFile(_hFileMap, FILE_MAP_READ, 0, 0, _FileSize)
                     ReDim _Buf(_FileSize - 1)
@@ -367,7 +368,6 @@ Module Module1
                 Else
                     _pBMP = Bitmap.FromFile(_MkFile)
                 End If
-                CloseHandle(_hFile)
             Else
                 _pBMP = Bitmap.FromFile(_MkFile)
             End If
